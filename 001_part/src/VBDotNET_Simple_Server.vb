@@ -157,7 +157,7 @@ Public Class VBDotNET_Simple_Server
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("Simulation.Numeric")
-            tag.SetVQT(Convert.ToInt32(SimulationNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+            tag.SetVQT(Convert.ToInt32(SimulationNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         End If
     End Sub
 
@@ -166,7 +166,7 @@ Public Class VBDotNET_Simple_Server
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("Simulation.CheckBox")
-            tag.SetVQT(SimulationCheckbox.Checked, TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+            tag.SetVQT(SimulationCheckbox.Checked, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         End If
     End Sub
 
@@ -176,7 +176,7 @@ Public Class VBDotNET_Simple_Server
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("User.CheckBox")
-            tag.SetVQT(UserCheckBox.Checked, TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+            tag.SetVQT(UserCheckBox.Checked, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         End If
     End Sub
 
@@ -185,7 +185,7 @@ Public Class VBDotNET_Simple_Server
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("User.Numeric")
-            tag.SetVQT(Convert.ToInt32(UserNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+            tag.SetVQT(Convert.ToInt32(UserNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         End If
     End Sub
 
@@ -194,7 +194,7 @@ Public Class VBDotNET_Simple_Server
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("User.TextBox")
-            tag.SetVQT(UserTextBox.Text, TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+            tag.SetVQT(UserTextBox.Text, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         End If
     End Sub
 #End Region
@@ -217,7 +217,7 @@ Public Class VBDotNET_Simple_Server
         ' their values. When a random draw equals the current value, no event fires and that tag
         ' keeps its old timestamp.
         myOpcTags("Simulation.ProgressBar").SetVQT(Convert.ToInt32(SimulationProgressBar.Value), _
-            TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+            TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         'It is interesting to note that on clients connected (burst speeed default 1 second
         'the simulation numeric normally times out due to a 1000 msec update update rate, i.e.
         'you burst at almost the same speed as the T/O time of the client updates, and so that
@@ -322,17 +322,17 @@ Public Class VBDotNET_Simple_Server
                 Case "User.CheckBox"
                     ' Reads are answered from the current screen state, so a read always returns
                     ' what the form shows at that moment.
-                    eventArgs.Tags(Index).SetVQT(UserCheckBox.Checked, TORRALIX.SLIKDA.Interop.QualityStatus.Good, System.DateTime.Now)
+                    eventArgs.Tags(Index).SetVQT(UserCheckBox.Checked, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, System.DateTime.Now)
                 Case "User.Numeric"
-                    eventArgs.Tags(Index).SetVQT(Convert.ToInt32(UserNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+                    eventArgs.Tags(Index).SetVQT(Convert.ToInt32(UserNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
                 Case "User.TextBox"
-                    eventArgs.Tags(Index).SetVQT(UserTextBox.Text, TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+                    eventArgs.Tags(Index).SetVQT(UserTextBox.Text, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
                 Case "Simulation.ProgressBar"
-                    eventArgs.Tags(Index).SetVQT(SimulationProgressBar.Value, TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+                    eventArgs.Tags(Index).SetVQT(SimulationProgressBar.Value, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
                 Case "Simulation.Numeric"
-                    eventArgs.Tags(Index).SetVQT(Convert.ToInt32(SimulationNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+                    eventArgs.Tags(Index).SetVQT(Convert.ToInt32(SimulationNumeric.Value), TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
                 Case "Simulation.CheckBox"
-                    eventArgs.Tags(Index).SetVQT(SimulationCheckbox.Checked, TORRALIX.SLIKDA.Interop.QualityStatus.Good, Now)
+                    eventArgs.Tags(Index).SetVQT(SimulationCheckbox.Checked, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
             End Select
 
             ' Set the read Error to OPC_E_NOERROR ( = 0)

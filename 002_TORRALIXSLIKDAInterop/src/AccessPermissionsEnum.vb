@@ -4,4 +4,5 @@
 Public Enum AccessPermissionsEnum
     sdaReadAccess = &H1
     sdaWriteAccess = &H2
+    ReadandWrite = &H3
 End Enum

@@ -616,11 +616,11 @@ Public Class SLIKServer
 
 
     ''' <summary>
-    ''' This method is not part of ISLIKServer3, so it can only be called through a SLIKServer
-    ''' reference. Thumbprint is ByRef so the control can return it to the caller.
+    ''' This method is part of ISLIKServer3 and forwards to the control like the others.
+    ''' Thumbprint is ByRef so the control can return it to the caller.
     ''' </summary>
     <System.Runtime.InteropServices.DispIdAttribute(7)> _
-    Public Sub CreateOpcUACertificate(ByVal CertLocation As UACertLocationEnum, ByVal NodeName As String, ByVal URI As String, ByVal CommonName As String, ByVal Organization As String, ByVal OrganizationUnit As String, ByVal Location As String, ByVal State As String, ByVal Country As String, ByVal CertLocation1 As String, ByVal CertLocation2 As String, ByRef Thumbprint As String)
+    Public Sub CreateOpcUACertificate(ByVal CertLocation As UACertLocationEnum, ByVal NodeName As String, ByVal URI As String, ByVal CommonName As String, ByVal Organization As String, ByVal OrganizationUnit As String, ByVal Location As String, ByVal State As String, ByVal Country As String, ByVal CertLocation1 As String, ByVal CertLocation2 As String, ByRef Thumbprint As String) Implements ISLIKServer3.CreateOpcUACertificate
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("CreateOpcUACertificate", _
             AxHost.ActiveXInvokeKind.MethodInvoke)
