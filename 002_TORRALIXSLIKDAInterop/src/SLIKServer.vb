@@ -629,6 +629,24 @@ Public Class SLIKServer
     End Sub
 
 
+    ''' <summary>
+    ''' Off Windows there is no COM to host the control: it is created by its ProgID, and the
+    ''' multicaster is handed to its connection point as ConnectionPointCookie does on Windows.
+    ''' AxHost.ConnectionPointCookie must not be constructed there.
+    ''' </summary>
+    Protected Overrides Sub CreateHandle()
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            MyBase.CreateHandle()
+        ElseIf ocx Is Nothing Then
+            ocx = CType(CreateObject("ServerControl.SLIKServerControl"), ISLIKServer3)
+            eventMulticaster = New SLIKServerEventMulticaster(Me)
+            Dim point As ComTypes.IConnectionPoint = Nothing
+            Dim adviseCookie As Integer
+            CType(ocx, ComTypes.IConnectionPointContainer).FindConnectionPoint(GetType(_ISLIKServerEvents3).GUID, point)
+            point.Advise(eventMulticaster, adviseCookie)
+        End If
+    End Sub
+
     'Handles the events during the managed activeX container wrapper object existence    
     Protected Overrides Sub CreateSink()
         ' The multicaster must exist before the cookie, because creating the cookie subscribes
