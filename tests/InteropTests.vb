@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports System.Drawing.Design
 Imports System.Windows.Forms.Design
-Imports TORRALIX.SLIKDA.Interop
 
 Public Class InteropTests
 
