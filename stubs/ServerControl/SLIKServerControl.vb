@@ -1,13 +1,14 @@
 ' Stand-in for the server control (stubs/): the real control is a Windows ActiveX control that
 ' can't be had here. SLIKServer creates this class by its ProgID off Windows. It keeps the tags and
-' settings it is given, registers the server in the current user's registry, and raises its events
-' by calling the sink's methods by name, as a COM control calls an event interface.
+' settings it is given, registers the server in the current user's registry, serves clients on a
+' TCP port (ClientPort.vb), and raises its events by calling the sink's methods by name, as a COM
+' control calls an event interface.
 
 ''' <summary>
 ''' The server control: ISLIKServer3, with a connection point for the _ISLIKServerEvents3 sink.
 ''' </summary>
 <ProgId("ServerControl.SLIKServerControl")>
-Public Class SLIKServerControl
+Partial Public Class SLIKServerControl
     Implements ISLIKServer3, IConnectionPointContainer, IConnectionPoint
 
     ''' <summary>The IID of _ISLIKServerEvents3, the event interface that the sink implements.</summary>
@@ -35,19 +36,6 @@ Public Class SLIKServerControl
     Public ReadOnly Property SLIKTags As ISLIKTags = New SLIKTags() Implements ISLIKServer3.SLIKTags
     ''' <summary>The stand-in keeps no statistics.</summary>
     Public ReadOnly Property SLIKStatistics As ISLIKStatistics Implements ISLIKServer3.SLIKStatistics
-
-    Public ReadOnly Property InUse As Boolean Implements ISLIKServer3.InUse
-        Get
-            Return False
-        End Get
-    End Property
-
-    Public Sub StartServer() Implements ISLIKServer3.StartServer
-        ServerStatus = ServerStatusEnum.sdaStatusRunning
-    End Sub
-
-    Public Sub RequestDisconnect(reason As String) Implements ISLIKServer3.RequestDisconnect
-    End Sub
 
     ''' <summary>
     ''' Writes ProgID to CLSID and CLSID to the program's path under the current user's classes.
