@@ -4,8 +4,19 @@ Imports Microsoft.Win32
 
 Public Class FormTests
 
-    ''' <summary>Shows the form as the program does and lets Form1_Load run.</summary>
+    ''' <summary>Points the client port at a free port of this machine.</summary>
+    Friend Shared Function UseFreePort() As Integer
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Environment.SetEnvironmentVariable("SLIKSERVER_PORT", port.ToString())
+        Return port
+    End Function
+
+    ''' <summary>Shows the form as the program does, on a free client port, and lets Form1_Load run.</summary>
     Friend Shared Function ShowForm() As VBDotNET_Simple_Server
+        UseFreePort()
         Dim form As New VBDotNET_Simple_Server()
         form.Show()
         Application.DoEvents()
@@ -42,12 +53,15 @@ Public Class FormTests
         End Using
     End Sub
 
-    ''' <summary>Runs App.exe with the switch until the condition holds, then ends it.</summary>
+    ''' <summary>Runs App.exe with the switch until the condition holds, checks that it serves no clients, then ends it.</summary>
     Private Shared Sub RunAppUntil(switch As String, condition As Func(Of Boolean))
         Dim app = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.exe")
+        Dim port = UseFreePort()
         Using process = Diagnostics.Process.Start("mono", """" & app & """ " & switch)
             Try
                 PumpUntil(condition)
+                Threading.Thread.Sleep(500)
+                Assert.Throws(Of SocketException)(Sub() Call New TcpClient().Connect(IPAddress.Loopback, port))
             Finally
                 process.Kill()
                 process.WaitForExit()
