@@ -53,11 +53,12 @@ Public Class FormTests
         End Using
     End Sub
 
+    Private Shared ReadOnly AppPath As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.exe")
+
     ''' <summary>Runs App.exe with the switch until the condition holds, checks that it serves no clients, then ends it.</summary>
     Private Shared Sub RunAppUntil(switch As String, condition As Func(Of Boolean))
-        Dim app = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.exe")
         Dim port = UseFreePort()
-        Using process = Diagnostics.Process.Start("mono", """" & app & """ " & switch)
+        Using process = Diagnostics.Process.Start("mono", """" & AppPath & """ " & switch)
             Try
                 PumpUntil(condition)
                 Threading.Thread.Sleep(500)
@@ -82,8 +83,7 @@ Public Class FormTests
 
         RunAppUntil("/regserver", Function() Listed("Software\Classes\CLSID\" & clsid, "LocalServer32"))
         Assert.Equal(clsid, Registry.CurrentUser.OpenSubKey("Software\Classes\" & progId & "\CLSID").GetValue(""))
-        Assert.Equal(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.exe"),
-                     Registry.CurrentUser.OpenSubKey("Software\Classes\CLSID\" & clsid & "\LocalServer32").GetValue(""))
+        Assert.Equal(AppPath, Registry.CurrentUser.OpenSubKey("Software\Classes\CLSID\" & clsid & "\LocalServer32").GetValue(""))
 
         RunAppUntil("/unregserver", Function() Not Listed("Software\Classes", progId) AndAlso Not Listed("Software\Classes\CLSID", clsid))
     End Sub
