@@ -162,7 +162,7 @@ Public Class VBDotNET_Simple_Server
     End Sub
 
     'Simulation CheckBox
-    Private Sub SimulationCheckbox_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimulationCheckbox.CheckStateChanged
+    Private Sub SimulationCheckbox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimulationCheckbox.CheckedChanged
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("Simulation.CheckBox")
@@ -171,8 +171,8 @@ Public Class VBDotNET_Simple_Server
     End Sub
 
     'User Controls
-    Private Sub UserCheckBox_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-    Handles UserCheckBox.CheckStateChanged
+    Private Sub UserCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Handles UserCheckBox.CheckedChanged
         If Not myOpcTags Is Nothing Then
             Dim tag As TORRALIX.SLIKDA.Interop.ISLIKTag
             tag = myOpcTags("User.CheckBox")
