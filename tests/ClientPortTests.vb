@@ -74,6 +74,9 @@ Public Class ClientPortTests
 
             Assert.Equal("ERROR", client.Ask("WRITE", "User.Numeric", "500")(0))
             Assert.Equal({"User.Numeric", "42"}, client.Ask("CACHE", "User.Numeric").Take(2))
+
+            Assert.Equal({"sdaSOK", "sdaSOK"}, client.Ask("WRITE", "User.CheckBox", "true"))
+            Assert.Equal({"User.CheckBox", "True", "192"}, client.Ask("CACHE", "User.CheckBox").Take(3))
         End Using
     End Sub
 

@@ -93,7 +93,7 @@ Public Class FormTests
         Using form = ShowForm()
             Dim tags = Find(Of SLIKServer)(form, "SlikServer1").SLIKTags
             Find(Of TextBox)(form, "UserTextBox").Text = "typed"
-            Find(Of CheckBox)(form, "UserCheckBox").CheckState = CheckState.Checked
+            Find(Of CheckBox)(form, "UserCheckBox").Checked = True
             Find(Of NumericUpDown)(form, "UserNumeric").Value = 42
             Assert.Equal("typed", tags("User.TextBox").Value)
             Assert.True(tags("User.CheckBox").Value)
@@ -105,9 +105,9 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub SimulationRunsTheTimerAndATickSetsTheProgressBarTag()
+    Public Sub SimulationRunsTheTimerAndTicksSetTheProgressBarAndCheckBoxTags()
         Using form = ShowForm()
-            Dim tag = Find(Of SLIKServer)(form, "SlikServer1").SLIKTags("Simulation.ProgressBar")
+            Dim tags = Find(Of SLIKServer)(form, "SlikServer1").SLIKTags, tag = tags("Simulation.ProgressBar")
             Dim timer = CType(GetType(VBDotNET_Simple_Server).GetProperty("Timer1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Timer)
             Find(Of NumericUpDown)(form, "NumericUpDown1").Value = 100
             Find(Of CheckBox)(form, "SimulationEnabled").CheckState = CheckState.Checked
@@ -116,6 +116,10 @@ Public Class FormTests
 
             PumpUntil(Function() tag.Quality = 192S)
             Assert.Equal(Find(Of ProgressBar)(form, "SimulationProgressBar").Value, tag.Value)
+
+            ' The box flips on about half the ticks; its tag follows it.
+            Dim box = Find(Of CheckBox)(form, "SimulationCheckbox"), boxTag = tags("Simulation.CheckBox")
+            PumpUntil(Function() boxTag.Quality = 192S AndAlso boxTag.Value = box.Checked)
         End Using
     End Sub
 
