@@ -72,8 +72,10 @@ Public Class ClientPortTests
             Assert.Equal(42, tags("User.Numeric").Value)
             Assert.Equal("written text", tags("User.TextBox").Value)
 
-            Assert.Equal("ERROR", client.Ask("WRITE", "User.Numeric", "500")(0))
+            ' The refused item fails alone; the write goes on with the next one.
+            Assert.Equal({"sdaSFalse", "sdaERange", "sdaSOK"}, client.Ask("WRITE", "User.Numeric", "500", "User.TextBox", "after"))
             Assert.Equal({"User.Numeric", "42"}, client.Ask("CACHE", "User.Numeric").Take(2))
+            Assert.Equal("after", tags("User.TextBox").Value)
 
             Assert.Equal({"sdaSOK", "sdaSOK"}, client.Ask("WRITE", "User.CheckBox", "true"))
             Assert.Equal({"User.CheckBox", "True", "192"}, client.Ask("CACHE", "User.CheckBox").Take(3))

@@ -216,8 +216,11 @@ Public Class VBDotNET_Simple_Server
         ' checkbox tags are pushed by their own change handlers when the two lines above change
         ' their values. When a random draw equals the current value, no event fires and that tag
         ' keeps its old timestamp.
-        myOpcTags("Simulation.ProgressBar").SetVQT(Convert.ToInt32(SimulationProgressBar.Value), _
-            TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
+        ' In register or unregister mode there are no tags to push.
+        If Not myOpcTags Is Nothing Then
+            myOpcTags("Simulation.ProgressBar").SetVQT(Convert.ToInt32(SimulationProgressBar.Value), _
+                TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
+        End If
         'It is interesting to note that on clients connected (burst speeed default 1 second
         'the simulation numeric normally times out due to a 1000 msec update update rate, i.e.
         'you burst at almost the same speed as the T/O time of the client updates, and so that
@@ -271,33 +274,38 @@ Public Class VBDotNET_Simple_Server
             'UI is a simple method call, in a non-simulation server it 
             'could actually listen to some physical device, reaching
             'values which could not be otherwise obtained.
-            Select Case theTag.Name
-                ' Setting a control here raises its change handler, which writes the value back
-                ' into the tag with Good quality and the current time.
-                Case "User.CheckBox"
-                    UserCheckBox.Checked = Convert.ToBoolean(value)
-                Case "User.Numeric"
-                    ' UserNumeric keeps the default range of 0 to 100, and a written value outside
-                    ' it is rejected by Value.
-                    UserNumeric.Value = Convert.ToInt32(value)
-                Case "User.TextBox"
-                    UserTextBox.Text = Convert.ToString(value)
-                Case "Simulation.ProgressBar"
-                    ' The written value must fall within the progress bar's range of 0 to 100.
-                    SimulationProgressBar.Value = Convert.ToInt32(value)
-                Case "Simulation.Numeric"
-                    ' The written value must fall within 0 to 9999999.
-                    SimulationNumeric.Value = Convert.ToInt32(value)
-                Case "Simulation.CheckBox"
-                    SimulationCheckbox.Checked = Convert.ToBoolean(value)
-            End Select
+            Try
+                Select Case theTag.Name
+                    ' Setting a control here raises its change handler, which writes the value back
+                    ' into the tag with Good quality and the current time.
+                    Case "User.CheckBox"
+                        UserCheckBox.Checked = Convert.ToBoolean(value)
+                    Case "User.Numeric"
+                        ' UserNumeric keeps the default range of 0 to 100, and a written value outside
+                        ' it is rejected by Value, which answers sdaERange for the item.
+                        UserNumeric.Value = Convert.ToInt32(value)
+                    Case "User.TextBox"
+                        UserTextBox.Text = Convert.ToString(value)
+                    Case "Simulation.ProgressBar"
+                        ' The written value must fall within the progress bar's range of 0 to 100.
+                        SimulationProgressBar.Value = Convert.ToInt32(value)
+                    Case "Simulation.Numeric"
+                        ' The written value must fall within 0 to 9999999.
+                        SimulationNumeric.Value = Convert.ToInt32(value)
+                    Case "Simulation.CheckBox"
+                        SimulationCheckbox.Checked = Convert.ToBoolean(value)
+                End Select
 
-            ' Set the write Error to OPC_E_NOERROR ( = 0)
-            eventArgs.Errors(Index) = 0
+                ' Set the write Error to OPC_E_NOERROR ( = 0)
+                eventArgs.Errors(Index) = 0
+            Catch ex As ArgumentOutOfRangeException
+                ' The control refused the value: this item alone fails, with OPC_E_RANGE.
+                eventArgs.Errors(Index) = TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaERange
+            End Try
         Next
 
-        ' Set the function return value to 0.
-        eventArgs.Result = 0
+        ' Set the function return value to 0, or to S_FALSE where an item failed.
+        eventArgs.Result = If(eventArgs.Errors.Any(Function(code) code <> 0), TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSFalse, 0)
     End Sub
 
     'Handle Read events.  
