@@ -41,13 +41,15 @@ Public Class InteropTests
     <Fact>
     Public Sub TheGuidEditorGeneratesANewGuidOrKeepsTheValue()
         Dim editor = CType(TypeDescriptor.GetProperties(GetType(SLIKServer))("CLSID").GetEditor(GetType(UITypeEditor)), UITypeEditor)
-        Const old As String = "{00000000-0000-0000-0000-000000000001}"
+        Const old As String = "{00000000-0000-0000-0000-000000000001}", guid As String = "^\{[0-9A-F]{8}-[0-9A-F]{4}-[0-9A-F]{4}-[0-9A-F]{4}-[0-9A-F]{12}\}$"
 
         Dim generated = CStr(editor.EditValue(Nothing, New DesignerHost("Auto Generate"), old))
-        Assert.Matches("^\{[0-9A-F]{8}-[0-9A-F]{4}-[0-9A-F]{4}-[0-9A-F]{4}-[0-9A-F]{12}\}$", generated)
+        Assert.Matches(guid, generated)
         Assert.NotEqual(old, generated)
 
         Assert.Equal(old, editor.EditValue(Nothing, New DesignerHost(Nothing), old))
+        ' An unset property is offered auto generation too.
+        Assert.Matches(guid, CStr(editor.EditValue(Nothing, New DesignerHost("Auto Generate"), Nothing)))
     End Sub
 
 End Class

@@ -17,7 +17,8 @@ Friend Class GUIDEditor
             ' Any selection closes the drop-down, so DropDownControl returns after a single pick.
             AddHandler lb.SelectedIndexChanged, AddressOf Me.CloseDropDown
             lb.Items.Add("Auto Generate")
-            lb.Items.Add(CType(value, String))
+            ' An unset value has no item of its own; Auto Generate is still offered.
+            If Not (value Is Nothing) Then lb.Items.Add(CType(value, String))
             lb.Height = lb.ItemHeight * 2
             lb.IntegralHeight = True
             lb.BorderStyle = BorderStyle.None

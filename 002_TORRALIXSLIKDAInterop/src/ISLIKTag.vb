@@ -34,10 +34,9 @@ Public Interface ISLIKTag
                          <[In]()> Optional ByVal Quality As Short = -1S, _
                          <[In]()> Optional ByVal Timestamp As DateTime = Nothing)
     ''' <summary>
-    ''' PreserveSig stops HRESULT-to-exception translation, and as a Sub the call reports no failure
-    ''' to the caller.
+    ''' A failure HRESULT from the server reaches the caller as an exception.
     ''' </summary>
     <System.Runtime.InteropServices.DispId(14)> _
-    <MethodImpl(MethodImplOptions.PreserveSig Or MethodImplOptions.InternalCall)> _
+    <MethodImpl(MethodImplOptions.InternalCall)> _
     Sub SetTagPropertyValue(<[In](), [Optional]()> ByVal ID As Integer, <[In](), [Optional](), MarshalAs(UnmanagedType.Struct)> ByVal PropertyValue As Object)
 End Interface

@@ -391,7 +391,7 @@ Public Class SLIKServer
     ''' EditorBrowsable Never also hides this property from code completion. It can still be
     ''' called from code.
     ''' </summary>
-    <System.Runtime.InteropServices.DispIdAttribute(15), _
+    <System.Runtime.InteropServices.DispIdAttribute(16), _
     System.ComponentModel.Browsable(False), _
     System.ComponentModel.DesignerSerializationVisibilityAttribute( _
     System.ComponentModel.DesignerSerializationVisibility.Hidden), _
@@ -555,7 +555,7 @@ Public Class SLIKServer
     End Sub
 
 
-    <System.Runtime.InteropServices.DispIdAttribute(1)> _
+    <System.Runtime.InteropServices.DispIdAttribute(27)> _
     Public Sub SetOpcUAEnable(ByVal EnableOPCUA As Boolean) Implements ISLIKServer3.SetOpcUAEnable
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("SetOpcUAEnable", _
@@ -565,7 +565,7 @@ Public Class SLIKServer
     End Sub
 
 
-    <System.Runtime.InteropServices.DispIdAttribute(2)> _
+    <System.Runtime.InteropServices.DispIdAttribute(28)> _
     Public Sub SetOpcUAConfigFile(ByVal ConfigType As UAConfigEnum, ByVal OPCUAConfig As String) Implements ISLIKServer3.SetOpcUAConfigFile
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("SetOpcUAConfigFile", _
@@ -575,7 +575,7 @@ Public Class SLIKServer
     End Sub
 
 
-    <System.Runtime.InteropServices.DispIdAttribute(3)> _
+    <System.Runtime.InteropServices.DispIdAttribute(29)> _
     Public Sub ReadOpcUAConfigFile(ByRef OPCUAConfig As String) Implements ISLIKServer3.ReadOpcUAConfigFile
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("ReadOpcUAConfigFile", _
@@ -585,7 +585,7 @@ Public Class SLIKServer
     End Sub
 
 
-    <System.Runtime.InteropServices.DispIdAttribute(4)> _
+    <System.Runtime.InteropServices.DispIdAttribute(30)> _
     Public Sub SetOpcUAApplicationDirectory(ByVal ApplicationDirectory As String) Implements ISLIKServer3.SetOpcUAApplicationDirectory
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("SetOpcUAApplicationDirectory", _
@@ -595,7 +595,7 @@ Public Class SLIKServer
     End Sub
 
 
-    <System.Runtime.InteropServices.DispIdAttribute(5)> _
+    <System.Runtime.InteropServices.DispIdAttribute(31)> _
     Public Sub GetOPCUAApplicationDirectory(ByRef ApplicationDirectory As String) Implements ISLIKServer3.GetOPCUAApplicationDirectory
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("GetOPCUAApplicationDirectory", _
@@ -605,7 +605,7 @@ Public Class SLIKServer
     End Sub
 
 
-    <System.Runtime.InteropServices.DispIdAttribute(6)> _
+    <System.Runtime.InteropServices.DispIdAttribute(32)> _
     Public Sub RestartOpcUAServer() Implements ISLIKServer3.RestartOpcUAServer
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("RestartOpcUAServer", _
@@ -619,7 +619,7 @@ Public Class SLIKServer
     ''' This method is part of ISLIKServer3 and forwards to the control like the others.
     ''' Thumbprint is ByRef so the control can return it to the caller.
     ''' </summary>
-    <System.Runtime.InteropServices.DispIdAttribute(7)> _
+    <System.Runtime.InteropServices.DispIdAttribute(33)> _
     Public Sub CreateOpcUACertificate(ByVal CertLocation As UACertLocationEnum, ByVal NodeName As String, ByVal URI As String, ByVal CommonName As String, ByVal Organization As String, ByVal OrganizationUnit As String, ByVal Location As String, ByVal State As String, ByVal Country As String, ByVal CertLocation1 As String, ByVal CertLocation2 As String, ByRef Thumbprint As String) Implements ISLIKServer3.CreateOpcUACertificate
         If (ocx Is Nothing) Then
             Throw New AxHost.InvalidActiveXStateException("CreateOpcUACertificate", _
