@@ -64,8 +64,12 @@ Public Class ClientPortTests
     <Fact>
     Public Sub AWriteSetsTheScreenAndATooLargeNumberAnswersAnError()
         Using form = ShowForm(), client As New Client()
+            ' The form's handlers run on the form's thread, as a control's events do.
+            Dim handlerThread As Threading.Thread = Nothing
+            AddHandler Find(Of SLIKServer)(form, "SlikServer1").OnWrite, Sub(sender, e) handlerThread = Threading.Thread.CurrentThread
             Assert.Equal({"sdaSOK", "sdaSOK", "sdaSOK", "sdaEUnknownItemID"},
                          client.Ask("WRITE", "User.Numeric", "42", "User.TextBox", "written text", "No.Such", "1"))
+            Assert.Same(Threading.Thread.CurrentThread, handlerThread)
             Assert.Equal(42, Find(Of NumericUpDown)(form, "UserNumeric").Value)
             Assert.Equal("written text", Find(Of TextBox)(form, "UserTextBox").Text)
             Dim tags = Find(Of SLIKServer)(form, "SlikServer1").SLIKTags

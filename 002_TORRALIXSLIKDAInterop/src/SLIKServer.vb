@@ -647,6 +647,15 @@ Public Class SLIKServer
         End If
     End Sub
 
+    ''' <summary>
+    ''' Off Windows the control has no window of its own, and Control.Invoke would run the handlers
+    ''' on the calling thread: the form's window runs them instead, on the form's thread.
+    ''' </summary>
+    Private Shadows Function Invoke(ByVal method As [Delegate], ByVal ParamArray args() As Object) As Object
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return MyBase.Invoke(method, args)
+        Return FindForm().Invoke(method, args)
+    End Function
+
     'Handles the events during the managed activeX container wrapper object existence    
     Protected Overrides Sub CreateSink()
         ' The multicaster must exist before the cookie, because creating the cookie subscribes
