@@ -686,7 +686,6 @@ Public Class SLIKServer
     Protected NotOverridable Overrides Sub AttachInterfaces()
         Try
             ocx = CType(GetOcx(), ISLIKServer3)
-            ocx = CType(Me.GetOcx, ISLIKServer3)
         Catch ex As Exception
         End Try
     End Sub
@@ -940,18 +939,12 @@ Public Class SLIKServer
 
         <System.Runtime.InteropServices.DispIdAttribute(9)> _
         Public Sub OnRead(ByVal Count As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Tags As System.Array, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef AccessPaths As String(), <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Errors() As Integer, ByRef Result As Integer) Implements _ISLIKServerEvents3.OnRead
-            Dim objs As ISLIKTag()
-            Dim args As OnReadEventArgs
-
-            objs = getISLIKTags(Count, Tags)
-            args = New OnReadEventArgs(Count, objs, AccessPaths, Errors, Result)
+            Dim args As New OnReadEventArgs(Count, getISLIKTags(Count, Tags), AccessPaths, Errors, Result)
             parent.RaiseOnOnRead(parent, args)
-            Dim dws As DispatchWrapper()
             ' The wrappers are built after the event is raised and from the original Tags
             ' array, not from args.Tags. Moving this above the raise would not change what is
             ' returned.
-            dws = getDispatchWrappers(Count, Tags)
-            Tags = dws
+            Tags = getDispatchWrappers(Count, Tags)
             ' args.Errors starts as the same array the server passed in. A handler can fill it
             ' in place or assign a new array, and either way the result reaches the server
             ' here.
@@ -961,42 +954,27 @@ Public Class SLIKServer
 
         <System.Runtime.InteropServices.DispIdAttribute(10)> _
         Public Sub OnWrite(ByVal Count As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Tags As System.Array, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef AccessPaths As String(), <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Values As Object(), <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Errors() As Integer, ByRef Result As Integer) Implements _ISLIKServerEvents3.OnWrite
-            Dim objs As ISLIKTag()
-            Dim args As OnWriteEventArgs
-            objs = getISLIKTags(Count, Tags)
-            args = New OnWriteEventArgs(Count, objs, AccessPaths, Values, Errors, Result)
+            Dim args As New OnWriteEventArgs(Count, getISLIKTags(Count, Tags), AccessPaths, Values, Errors, Result)
             parent.RaiseOnOnWrite(parent, args)
-            Dim dws As DispatchWrapper()
-            dws = getDispatchWrappers(Count, Tags)
-            Tags = dws
+            Tags = getDispatchWrappers(Count, Tags)
             Errors = args.Errors
             Result = args.Result
         End Sub
 
         <System.Runtime.InteropServices.DispIdAttribute(11)> _
         Public Sub OnWriteVQT(ByVal Count As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Tags As System.Array, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef AccessPaths As String(), <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Values As Object(), <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Qualities() As Short, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Timestamps() As Date, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Errors() As Integer, ByRef Result As Integer) Implements _ISLIKServerEvents3.OnWriteVQT
-            Dim objs As ISLIKTag()
-            Dim args As OnWriteVQTEventArgs
-            objs = getISLIKTags(Count, Tags)
-            args = New OnWriteVQTEventArgs(Count, objs, AccessPaths, Values, Qualities, Timestamps, Errors, Result)
+            Dim args As New OnWriteVQTEventArgs(Count, getISLIKTags(Count, Tags), AccessPaths, Values, Qualities, Timestamps, Errors, Result)
             parent.RaiseOnOnWriteVQT(parent, args)
-            Dim dws As DispatchWrapper()
-            dws = getDispatchWrappers(Count, Tags)
-            Tags = dws
+            Tags = getDispatchWrappers(Count, Tags)
             Errors = args.Errors
             Result = args.Result
         End Sub
 
         <System.Runtime.InteropServices.DispIdAttribute(12)> _
         Public Sub OnUpdate(ByVal Count As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef Tags As System.Array, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.AsAny)> ByRef AccessPaths As String(), ByVal groupUpdateRate As Integer) Implements _ISLIKServerEvents3.OnUpdate
-            Dim objs As ISLIKTag()
-            Dim args As OnUpdateEventArgs
-            objs = getISLIKTags(Count, Tags)
-            args = New OnUpdateEventArgs(Count, objs, AccessPaths, groupUpdateRate)
+            Dim args As New OnUpdateEventArgs(Count, getISLIKTags(Count, Tags), AccessPaths, groupUpdateRate)
             parent.RaiseOnOnUpdate(parent, args)
-            Dim dws As DispatchWrapper()
-            dws = getDispatchWrappers(Count, Tags)
-            Tags = dws
+            Tags = getDispatchWrappers(Count, Tags)
             ' Handlers may replace args.AccessPaths. Whatever array they leave there goes back
             ' to the server.
             AccessPaths = args.AccessPaths
