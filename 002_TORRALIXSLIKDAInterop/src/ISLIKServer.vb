@@ -151,7 +151,7 @@ Friend Interface _ISLIKServerEvents
     Sub OnRead(ByVal Count As Integer, <MarshalAs(UnmanagedType.AsAny)> ByRef Tags As Array, <MarshalAs(UnmanagedType.AsAny)> ByRef AccessPaths As String(), <MarshalAs(UnmanagedType.AsAny)> ByRef Errors As Integer(), ByRef result As Integer)
 
     <DispId(10), SuppressUnmanagedCodeSecurity()> _
-    Sub OnWrite(ByVal Count As Integer, <MarshalAs(UnmanagedType.AsAny)> ByRef Tags As Array, <MarshalAs(UnmanagedType.AsAny)> ByRef AcessPaths As String(), <MarshalAs(UnmanagedType.AsAny)> ByRef Values As Object(), <MarshalAs(UnmanagedType.AsAny)> ByRef Errors As Integer(), ByRef Result As Integer)
+    Sub OnWrite(ByVal Count As Integer, <MarshalAs(UnmanagedType.AsAny)> ByRef Tags As Array, <MarshalAs(UnmanagedType.AsAny)> ByRef AccessPaths As String(), <MarshalAs(UnmanagedType.AsAny)> ByRef Values As Object(), <MarshalAs(UnmanagedType.AsAny)> ByRef Errors As Integer(), ByRef Result As Integer)
 
     <DispId(11), SuppressUnmanagedCodeSecurity()> _
     Sub OnWriteVQT(ByVal Count As Integer, <MarshalAs(UnmanagedType.AsAny)> ByRef Tags As Array, <MarshalAs(UnmanagedType.AsAny)> ByRef AccessPaths As String(), <MarshalAs(UnmanagedType.AsAny)> ByRef Values As Object(), <MarshalAs(UnmanagedType.AsAny)> ByRef Qualities As Short(), <MarshalAs(UnmanagedType.AsAny)> ByRef Timestamps As Date(), <MarshalAs(UnmanagedType.AsAny)> ByRef Errors As Integer(), ByRef result As Integer)
