@@ -9,7 +9,7 @@ Friend Class GUIDEditor
     Inherits UITypeEditor
     Private edSvc As IWindowsFormsEditorService
     Public Overloads Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
-        If (Not (provider) Is Nothing) Then
+        If Not (provider Is Nothing) Then
             edSvc = CType(provider.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
         End If
         If Not (edSvc Is Nothing) Then
@@ -38,7 +38,7 @@ Friend Class GUIDEditor
     End Function
 
     Public Sub CloseDropDown(ByVal Sender As Object, ByVal eventArgs As EventArgs)
-        If (Not (edSvc) Is Nothing) Then
+        If Not (edSvc Is Nothing) Then
             edSvc.CloseDropDown()
         End If
     End Sub
