@@ -82,12 +82,12 @@ Public Class VBDotNET_Simple_Server
         ' These names must match exactly the strings used in the UI handlers, the Timer1_Tick
         ' lookup and the Select Case blocks in OnRead and OnWrite. A new tag needs an entry in
         ' every one of those places.
-        myOpcTags.Add("User.CheckBox", accessPermissions, 0, 0, Now, Nothing)
-        myOpcTags.Add("User.Numeric", accessPermissions, 0, 0, Now, Nothing)
-        myOpcTags.Add("User.TextBox", accessPermissions, 0, 0, Now, Nothing)
-        myOpcTags.Add("Simulation.ProgressBar", accessPermissions, 0, 0, Now, Nothing)
-        myOpcTags.Add("Simulation.Numeric", accessPermissions, 0, 0, Now, Nothing)
-        myOpcTags.Add("Simulation.CheckBox", accessPermissions, 0, 0, Now, Nothing)
+        myOpcTags.Add("User.CheckBox", accessPermissions, 0, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaBad, Now, Nothing)
+        myOpcTags.Add("User.Numeric", accessPermissions, 0, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaBad, Now, Nothing)
+        myOpcTags.Add("User.TextBox", accessPermissions, 0, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaBad, Now, Nothing)
+        myOpcTags.Add("Simulation.ProgressBar", accessPermissions, 0, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaBad, Now, Nothing)
+        myOpcTags.Add("Simulation.Numeric", accessPermissions, 0, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaBad, Now, Nothing)
+        myOpcTags.Add("Simulation.CheckBox", accessPermissions, 0, TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaBad, Now, Nothing)
 
         'now set the datatypes
         myOpcTags("User.CheckBox").DataType = TORRALIX.SLIKDA.Interop.VartypeEnum.VT_BOOL
@@ -206,9 +206,9 @@ Public Class VBDotNET_Simple_Server
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
         ' Next(100) returns 0 to 99, which fits the progress bar's default range of 0 to 100.
-        SimulationProgressBar.Value = Convert.ToInt32(randomizer.Next(100))
+        SimulationProgressBar.Value = randomizer.Next(100)
         ' Next(99999) returns 0 to 99998, well under SimulationNumeric's Maximum of 9999999.
-        SimulationNumeric.Value = Convert.ToDecimal(randomizer.Next(99999))
+        SimulationNumeric.Value = randomizer.Next(99999)
         ' Next(-1, 1) returns only -1 or 0. Convert.ToBoolean turns -1 into True and 0 into False,
         ' so the checkbox flips about half the time.
         SimulationCheckbox.Checked = Convert.ToBoolean(randomizer.Next(-1, 1))
@@ -218,7 +218,7 @@ Public Class VBDotNET_Simple_Server
         ' keeps its old timestamp.
         ' In register or unregister mode there are no tags to push.
         If Not myOpcTags Is Nothing Then
-            myOpcTags("Simulation.ProgressBar").SetVQT(Convert.ToInt32(SimulationProgressBar.Value), _
+            myOpcTags("Simulation.ProgressBar").SetVQT(SimulationProgressBar.Value, _
                 TORRALIX.SLIKDA.Interop.QualityStatusEnum.sdaGood, Now)
         End If
         'It is interesting to note that on clients connected (burst speeed default 1 second
@@ -265,9 +265,8 @@ Public Class VBDotNET_Simple_Server
         For Index = 0 To eventArgs.Count - 1
             ' Get the SLIKTag object and new value from the event arguments
             theTag = eventArgs.Tags(Index)
-            ' Values is read as an Object array indexed in parallel with Tags. Entry Index belongs
-            ' to tag Index.
-            value = CType(eventArgs.Values, Object())(Index)
+            ' Values is indexed in parallel with Tags. Entry Index belongs to tag Index.
+            value = eventArgs.Values(Index)
 
             'we basically set the data on the UI to the values supplied from the
             'OPC client.  In this case, the path from the server to the 
@@ -297,7 +296,7 @@ Public Class VBDotNET_Simple_Server
                 End Select
 
                 ' Set the write Error to OPC_E_NOERROR ( = 0)
-                eventArgs.Errors(Index) = 0
+                eventArgs.Errors(Index) = TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSOK
             Catch ex As ArgumentOutOfRangeException
                 ' The control refused the value: this item alone fails, with OPC_E_RANGE.
                 eventArgs.Errors(Index) = TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaERange
@@ -305,7 +304,7 @@ Public Class VBDotNET_Simple_Server
         Next
 
         ' Set the function return value to 0, or to S_FALSE where an item failed.
-        eventArgs.Result = If(eventArgs.Errors.Any(Function(code) code <> 0), TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSFalse, 0)
+        eventArgs.Result = If(eventArgs.Errors.Any(Function(code) code <> TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSOK), TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSFalse, TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSOK)
     End Sub
 
     'Handle Read events.  
@@ -344,11 +343,11 @@ Public Class VBDotNET_Simple_Server
             End Select
 
             ' Set the read Error to OPC_E_NOERROR ( = 0)
-            eventArgs.Errors(Index) = 0
+            eventArgs.Errors(Index) = TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSOK
         Next
 
         ' Set the function return value to 0.
-        eventArgs.Result = 0
+        eventArgs.Result = TORRALIX.SLIKDA.Interop.OPCDAErrorsEnum.sdaSOK
     End Sub
 #End Region
 
