@@ -48,7 +48,7 @@ Public Class ClientPortTests
         Using form = ShowForm(), client As New Client()
             Find(Of TextBox)(form, "UserTextBox").Text = "some text"
             Find(Of NumericUpDown)(form, "UserNumeric").Value = 33
-            Find(Of SLIKServer)(form, "SlikServer1").SLIKTags("User.TextBox").SetVQT("cached", 0S, Now)
+            Find(Of SLIKServer)(form, "SlikServer1").SLIKTags("User.TextBox").SetVQT("cached", QualityStatusEnum.sdaBad, Now)
 
             Dim cache = client.Ask("CACHE", "User.TextBox")
             Assert.Equal({"User.TextBox", "cached", "0"}, cache.Take(3))

@@ -99,7 +99,7 @@ Public Class FormTests
             Assert.True(tags("User.CheckBox").Value)
             Assert.Equal(42, tags("User.Numeric").Value)
             For Each name In {"User.TextBox", "User.CheckBox", "User.Numeric"}
-                Assert.Equal(192S, tags(name).Quality)
+                Assert.Equal(CShort(QualityStatusEnum.sdaGood), tags(name).Quality)
             Next
         End Using
     End Sub
@@ -114,12 +114,12 @@ Public Class FormTests
             Assert.True(timer.Enabled)
             Assert.Equal(100, timer.Interval)
 
-            PumpUntil(Function() tag.Quality = 192S)
+            PumpUntil(Function() tag.Quality = QualityStatusEnum.sdaGood)
             Assert.Equal(Find(Of ProgressBar)(form, "SimulationProgressBar").Value, tag.Value)
 
             ' The box flips on about half the ticks; its tag follows it.
             Dim box = Find(Of CheckBox)(form, "SimulationCheckbox"), boxTag = tags("Simulation.CheckBox")
-            PumpUntil(Function() boxTag.Quality = 192S AndAlso boxTag.Value = box.Checked)
+            PumpUntil(Function() boxTag.Quality = QualityStatusEnum.sdaGood AndAlso boxTag.Value = box.Checked)
         End Using
     End Sub
 
