@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class FormTests
